@@ -1,0 +1,3 @@
+Public Class dlProgress
+
+End Class
