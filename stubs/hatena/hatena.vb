@@ -29,7 +29,7 @@ Module hatena
             Dim body As Byte() = {}
             If IO.File.Exists(file) Then
                 body = IO.File.ReadAllBytes(file)
-                If Path.GetExtension(file) = ".html" OrElse Path.GetExtension(file) = "" Then type = "text/html"
+                If {".html", ""}.Contains(Path.GetExtension(file)) Then type = "text/html"
             Else
                 status = "404 Not Found"
             End If

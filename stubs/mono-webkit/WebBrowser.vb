@@ -70,7 +70,6 @@ Namespace Mono.WebKit
         Public Property Self As Object
         Public ReadOnly Property Initialized As Boolean = True
         Public Property Offline As Boolean
-        Public Property Url As String
         Public Property Title As String = ""
 
         Public Function Load(ByVal handle As IntPtr, ByVal width As Integer, ByVal height As Integer) As Boolean
@@ -137,6 +136,12 @@ Namespace Mono.WebKit
             End Get
         End Property
 
+        Public ReadOnly Property Url As String
+            Get
+                Return If(position >= 0, history(position), Nothing)
+            End Get
+        End Property
+
         Public ReadOnly Property HistoryCount As Integer
             Get
                 Return history.Count
@@ -178,7 +183,6 @@ Namespace Mono.WebKit
                 entry = history.Count - 1
             End If
             position = entry
-            Me.Url = url
             ' A page that fails to load ends the same way, with an empty title, as a browser's error page.
             Title = ""
             If e.Error Is Nothing Then Title = Regex.Match(e.Result, "<title>(.*?)</title>", RegexOptions.IgnoreCase Or RegexOptions.Singleline).Groups(1).Value
