@@ -67,7 +67,7 @@ Public Class mainFormTests
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         form = New main
         form.Show()
-        Assert.True(Within(10, Function() form.Text = "Ugomemo Viewer 1 - home"))
+        Assert.True(Shows("home"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -84,10 +84,15 @@ Public Class mainFormTests
         Return condition()
     End Function
 
+    ''' <summary>Whether the window shows the page's title within the seconds.</summary>
+    Private Function Shows(ByVal title As String, Optional ByVal seconds As Integer = 10) As Boolean
+        Return Within(seconds, Function() form.Text = "Ugomemo Viewer 1 - " & title)
+    End Function
+
     Private Sub Go(ByVal url As String, ByVal title As String)
         form.urlBar.Text = url
         form.navigatePage.PerformClick()
-        Assert.True(Within(10, Function() form.Text = "Ugomemo Viewer 1 - " & title))
+        Assert.True(Shows(title))
         Assert.Equal(url, form.urlBar.Text)
     End Sub
 
@@ -108,10 +113,10 @@ Public Class mainFormTests
     Public Sub backAndForwardMoveBetweenTwoPages()
         Go(standIns.Other, "hot")
         form.goBack.PerformClick()
-        Assert.True(Within(10, Function() form.Text = "Ugomemo Viewer 1 - home"))
+        Assert.True(Shows("home"))
         Assert.Equal(standIns.Home, form.urlBar.Text)
         form.goForward.PerformClick()
-        Assert.True(Within(10, Function() form.Text = "Ugomemo Viewer 1 - hot"))
+        Assert.True(Shows("hot"))
     End Sub
 
     <Fact>
@@ -120,12 +125,12 @@ Public Class mainFormTests
         Go("http://ugomemo.hatena.ne.jp/changing", "before")
         standIns.Page("ugomemo.hatena.ne.jp/changing", "<title>after</title>")
         form.reloadPage.PerformClick()
-        Assert.True(Within(10, Function() form.Text = "Ugomemo Viewer 1 - after"))
+        Assert.True(Shows("after"))
 
         form.urlBar.Text = standIns.Other
         form.navigatePage.PerformClick()
         form.stopLoadingPage.PerformClick()
-        Assert.False(Within(2, Function() form.Text = "Ugomemo Viewer 1 - hot"))
+        Assert.False(Shows("hot", 2))
     End Sub
 
     <Fact>
