@@ -103,8 +103,8 @@ Public Class main
                 End If
         End Select
 
-        ''ダウンロード用にwebclient初期化
-        If wc Is Nothing Then
+        ''ダウンロード用にwebclient初期化 (前のダウンロードが終わっていなければ別に用意する)
+        If wc Is Nothing OrElse wc.IsBusy Then
             wc = New WebClient()
         End If
 
@@ -116,7 +116,7 @@ Public Class main
 
 
         ''非同期でファイルのダウンロードを実行
-        wc.DownloadFileAsync(New Uri(dlUrl), My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & fileNameOfWorkFile)
+        wc.DownloadFileAsync(New Uri(dlUrl), My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & fileNameOfWorkFile, fileNameOfWorkFile)
 
 
 
@@ -133,7 +133,7 @@ Public Class main
         dlProgress.dlPercentage.Value = e.ProgressPercentage
 
         ''詳細にダウンロード状況を出す
-        dlProgress.dlDetail.Text = fileNameOfWorkFile & " をダウンロード中…"
+        dlProgress.dlDetail.Text = e.UserState & " をダウンロード中…"
 
     End Sub
 
@@ -145,9 +145,11 @@ Public Class main
             dlProgress.Close()
         Else
             dlProgress.Close()
+            MsgBox(e.UserState & " をダウンロードできませんでした。" & vbCrLf & e.Error.Message, MsgBoxStyle.Exclamation)
         End If
         ' Runs on every outcome, whether the download succeeded, was cancelled or failed.
-        wc.Dispose()
+        sender.Dispose()
+        If sender Is wc Then wc = Nothing
 
     End Sub
 
@@ -216,17 +218,15 @@ Public Class downloadFlipnote
         ''その作品のファイル名を作り出す
         dlFileName = Mid(workPageUrl, workPageUrl.IndexOf("DSi/movie") + 11)
         ''?が来る時点でそれまで。それ以降は不可
-        dlFileName = Mid(dlFileName, 1, dlFileName.IndexOf("?")) & "." & workFileExtension
+        dlFileName = Split(dlFileName, "?")(0) & "." & workFileExtension
 
 
         ''ダウンロードURLを作り上げる
         workPageUrl = workPageUrl.Replace("@DSi/movie", "")
         workPageUrl = workPageUrl.Replace("ne.jp/", "ne.jp/" & workFileExtension & "/")
 
-        ' The page URL must contain "?": IndexOf gives the count of characters before it, which
-        ' Mid uses as a length, and with no "?" the -1 makes Mid raise an ArgumentException. The
-        ' file name above is cut the same way.
-        workPageUrl = Mid(workPageUrl, 1, workPageUrl.IndexOf("?"))
+        ' The query from "?" on is dropped, as from the file name above; a URL without one stays whole.
+        workPageUrl = Split(workPageUrl, "?")(0)
         ''拡張子を新たに追加
         workPageUrl &= "." & workFileExtension
 

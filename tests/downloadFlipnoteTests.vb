@@ -12,6 +12,7 @@ Public Class downloadFlipnoteTests
     <InlineData("http://ugomemo.hatena.ne.jp/0123456789ABCDEF@DSi/movie/A1B2C3_0123456789ABC_000?in=hot")>
     <InlineData("http://www.ugomemo.hatena.ne.jp/0123456789ABCDEF@DSi/movie/A1B2C3_0123456789ABC_000?in=new")>
     <InlineData("http://flipnote.hatena.com/0123456789ABCDEF@DSi/movie/A1B2C3_0123456789ABC_000?in=hot")>
+    <InlineData("http://ugomemo.hatena.ne.jp/0123456789ABCDEF@DSi/movie/A1B2C3_0123456789ABC_000")>
     Public Sub aMoviePageGivesTheImageServerUrlAndFileName(page As String)
         Dim dlUrl As String = "", dlFileName As String = ""
         Assert.True(fp.downloadWorkFromFlipnote(page, "flv", dlUrl, dlFileName))

@@ -150,6 +150,13 @@ Public Class mainFormTests
             Assert.True(Within(10, Function() Not Application.OpenForms.OfType(Of dlProgress)().Any()))
             Assert.Equal(download.Item2 & " of the flipnote", IO.File.ReadAllText(Path.Combine(standIns.Desktop, "A1B2C3_0123456789ABC_000." & download.Item2)))
         Next
+
+        ' A second download chosen while the first still runs saves both files (19 bytes each).
+        Dim files = {"ppm", "flv"}.Select(Function(extension) Path.Combine(standIns.Desktop, "A1B2C3_0123456789ABC_000." & extension))
+        Array.ForEach(files.ToArray(), AddressOf IO.File.Delete)
+        form.downloadWork.PerformClick()
+        form.downloadAsFlv.PerformClick()
+        Assert.True(Within(10, Function() files.All(Function(file) IO.File.Exists(file) AndAlso New FileInfo(file).Length = 19)))
     End Sub
 
     <Fact>
