@@ -152,8 +152,8 @@ Public Class mainFormTests
         Next
 
         ' A second download chosen while the first still runs saves both files (19 bytes each).
-        Dim files = {"ppm", "flv"}.Select(Function(extension) Path.Combine(standIns.Desktop, "A1B2C3_0123456789ABC_000." & extension))
-        Array.ForEach(files.ToArray(), AddressOf IO.File.Delete)
+        Dim files = {"ppm", "flv"}.Select(Function(extension) Path.Combine(standIns.Desktop, "A1B2C3_0123456789ABC_000." & extension)).ToArray()
+        Array.ForEach(files, AddressOf IO.File.Delete)
         form.downloadWork.PerformClick()
         form.downloadAsFlv.PerformClick()
         Assert.True(Within(10, Function() files.All(Function(file) IO.File.Exists(file) AndAlso New FileInfo(file).Length = 19)))
