@@ -11,7 +11,7 @@ Public Class main
     ''ダウンローダとしてふるまうWebClient
     Public wc As System.Net.WebClient = Nothing
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "Ugomemo Viewer " & majorAppVer
     End Sub
 
