@@ -31,7 +31,7 @@ Partial Class main
         Me.reloadPage = New System.Windows.Forms.Button()
         Me.navigatePage = New System.Windows.Forms.Button()
         Me.webBrowser = New System.Windows.Forms.WebBrowser()
-        Me.fpViewMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.ugoViewMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.downloadWork = New System.Windows.Forms.ToolStripMenuItem()
         Me.downloadWorkAs = New System.Windows.Forms.ToolStripMenuItem()
         Me.downloadAsFlv = New System.Windows.Forms.ToolStripMenuItem()
@@ -44,7 +44,7 @@ Partial Class main
         Me.navigatePageCap = New System.Windows.Forms.ToolTip(Me.components)
         Me.reloadPageCap = New System.Windows.Forms.ToolTip(Me.components)
         Me.stopLodingPageCap = New System.Windows.Forms.ToolTip(Me.components)
-        Me.fpViewMenu.SuspendLayout()
+        Me.ugoViewMenu.SuspendLayout()
         Me.SuspendLayout()
         '
         'goBack
@@ -125,7 +125,7 @@ Partial Class main
         Me.webBrowser.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.webBrowser.ContextMenuStrip = Me.fpViewMenu
+        Me.webBrowser.ContextMenuStrip = Me.ugoViewMenu
         Me.webBrowser.IsWebBrowserContextMenuEnabled = False
         Me.webBrowser.Location = New System.Drawing.Point(12, 53)
         Me.webBrowser.MinimumSize = New System.Drawing.Size(20, 20)
@@ -135,11 +135,11 @@ Partial Class main
         Me.webBrowser.TabIndex = 6
         Me.webBrowser.Url = New System.Uri("http://www.ugomemo.hatena.ne.jp/", System.UriKind.Absolute)
         '
-        'fpViewMenu
+        'ugoViewMenu
         '
-        Me.fpViewMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.downloadWork, Me.downloadWorkAs, Me.ToolStripMenuItem2, Me.exitUgoView})
-        Me.fpViewMenu.Name = "ugoViewMenu"
-        Me.fpViewMenu.Size = New System.Drawing.Size(324, 98)
+        Me.ugoViewMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.downloadWork, Me.downloadWorkAs, Me.ToolStripMenuItem2, Me.exitUgoView})
+        Me.ugoViewMenu.Name = "ugoViewMenu"
+        Me.ugoViewMenu.Size = New System.Drawing.Size(324, 98)
         '
         'downloadWork
         '
@@ -192,7 +192,7 @@ Partial Class main
         Me.MinimumSize = New System.Drawing.Size(582, 529)
         Me.Name = "main"
         Me.Text = "Ugomemo Viewer 1"
-        Me.fpViewMenu.ResumeLayout(False)
+        Me.ugoViewMenu.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -204,7 +204,7 @@ Partial Class main
     Friend WithEvents reloadPage As System.Windows.Forms.Button
     Friend WithEvents navigatePage As System.Windows.Forms.Button
     Friend WithEvents webBrowser As System.Windows.Forms.WebBrowser
-    Friend WithEvents fpViewMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ugoViewMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents downloadWork As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents downloadWorkAs As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
