@@ -43,7 +43,7 @@ Partial Class main
         Me.urlBarCap = New System.Windows.Forms.ToolTip(Me.components)
         Me.navigatePageCap = New System.Windows.Forms.ToolTip(Me.components)
         Me.reloadPageCap = New System.Windows.Forms.ToolTip(Me.components)
-        Me.stopLodingPageCap = New System.Windows.Forms.ToolTip(Me.components)
+        Me.stopLoadingPageCap = New System.Windows.Forms.ToolTip(Me.components)
         Me.ugoViewMenu.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -91,7 +91,7 @@ Partial Class main
         Me.stopLoadingPage.Name = "stopLoadingPage"
         Me.stopLoadingPage.Size = New System.Drawing.Size(33, 35)
         Me.stopLoadingPage.TabIndex = 3
-        Me.stopLodingPageCap.SetToolTip(Me.stopLoadingPage, "ページの読み込みを中断します。")
+        Me.stopLoadingPageCap.SetToolTip(Me.stopLoadingPage, "ページの読み込みを中断します。")
         Me.stopLoadingPage.UseVisualStyleBackColor = True
         '
         'reloadPage
@@ -213,7 +213,7 @@ Partial Class main
     Friend WithEvents goForwardCap As System.Windows.Forms.ToolTip
     Friend WithEvents urlBarCap As System.Windows.Forms.ToolTip
     Friend WithEvents navigatePageCap As System.Windows.Forms.ToolTip
-    Friend WithEvents stopLodingPageCap As System.Windows.Forms.ToolTip
+    Friend WithEvents stopLoadingPageCap As System.Windows.Forms.ToolTip
     Friend WithEvents reloadPageCap As System.Windows.Forms.ToolTip
     Friend WithEvents downloadAsFlv As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents downloadAs3gp As System.Windows.Forms.ToolStripMenuItem
